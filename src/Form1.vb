@@ -92,7 +92,9 @@ Public Class Form1
 
     Private Sub CloseFileToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CloseFileToolStripMenuItem.Click
         Status.Text = Nothing
-        ' Removing the selected tab discards its grid without saving.
+        ' Removing the selected tab discards its grid without saving. The focus leaves the grid
+        ' first, since Mono's TabControl fails when a grid cell holds it during the removal.
+        TabControl.Focus()
         TabControl.TabPages.Remove(TabControl.SelectedTab)
     End Sub
 
@@ -440,12 +442,6 @@ Public Class Form1
 
     Sub SaveObjectsFile(filepath)
         Try
-            ' This deletion comes before any cell is read. If a row fails to convert below, the
-            ' message shows after the old file is gone.
-            If My.Computer.FileSystem.FileExists(filepath) Then
-                Kill(filepath)
-            End If
-
             Dim fileinfo As New List(Of ObjEditObjectsInfo)
             Dim DGV As DataGridView = TabControl.SelectedTab.Controls(0)
             ' Stops at Count - 2 so the grid's blank new-row placeholder, which is always the last
@@ -486,6 +482,11 @@ Public Class Form1
                 ObjInfo.ScaledOffSetsZ = DGV(23, row).Value
                 fileinfo.Add(ObjInfo)
             Next
+            ' The old file goes only once every row has converted, so a failed save leaves it
+            ' as it was.
+            If My.Computer.FileSystem.FileExists(filepath) Then
+                Kill(filepath)
+            End If
             Using Writer As New BinaryWriter(File.Open(filepath, FileMode.Create))
                 For Each row As ObjEditObjectsInfo In fileinfo
                     ' The write order must mirror the read order in Load_ObjectsInfo exactly, or
@@ -538,7 +539,7 @@ Public Class Form1
 
     Private Sub RowsAdded(ByVal sender As Object, ByVal e As DataGridViewRowsAddedEventArgs)
         ' Renumbers every row on each event, so headers stay equal to the row index after inserts.
-        Dim DGV As DataGridView = TabControl.SelectedTab.Controls(0)
+        Dim DGV As DataGridView = sender
         'Set row ID for datagrid
         For Each row As DataGridViewRow In DGV.Rows
             row.HeaderCell.Value = row.Index.ToString()
@@ -548,7 +549,7 @@ Public Class Form1
 
     Private Sub RowsRemoved(ByVal sender As Object, ByVal e As DataGridViewRowsRemovedEventArgs)
         ' Same renumbering after removal, so the indexes close the gap left by deleted rows.
-        Dim DGV As DataGridView = TabControl.SelectedTab.Controls(0)
+        Dim DGV As DataGridView = sender
 
         'Set row ID for datagrid
         For Each row As DataGridViewRow In DGV.Rows
