@@ -80,6 +80,7 @@ Public Class Form1
             newfile.Text = "New Objects File"
 
             TabControl.TabPages.Add(newfile)
+            TabControl.SelectedTab = newfile
 
             AddEventHandlers(DGV)
 
@@ -277,11 +278,10 @@ Public Class Form1
                             Next
 
                             Dim NewRow As DataRow
-                            ' Rows.Count includes the new-row placeholder. Its cells are Nothing,
-                            ' so ToString throws, the empty Catch swallows it, and the XML gets a
-                            ' final row of empty fields. The CSV branch filters that row out with
-                            ' IsNewRow.
-                            For ii As Integer = 0 To DGV.Rows.Count - 1
+                            ' Stops at Count - 2 so the grid's blank new-row placeholder, which is
+                            ' always the last row, is not written, as the CSV branch leaves it out
+                            ' with IsNewRow.
+                            For ii As Integer = 0 To DGV.Rows.Count - 2
                                 NewRow = dt.NewRow()
                                 For i = 0 To DGV.ColumnCount - 1
                                     Try
@@ -336,7 +336,9 @@ Public Class Form1
                 If TabControl.SelectedTab.Controls.Count > 0 Then
                     Dim DGV As DataGridView = TabControl.SelectedTab.Controls(0)
                     ' Removes the 24 unbound columns so that only the bound table's columns are
-                    ' shown once DataSource is set.
+                    ' shown once DataSource is set. The current cell is let go first, or Mono's
+                    ' grid drops the last bound row.
+                    DGV.CurrentCell = Nothing
                     DGV.Columns.Clear()
                     Dim Open As New OpenFileDialog()
                     Open.Title = "Open Your File"
@@ -359,7 +361,7 @@ Public Class Form1
                             ' Values bind as text, and SaveObjectsFile converts them to numbers
                             ' when saving.
                             DGV.DataSource = DataSetHere.Tables(0)
-                            Status.Text = DGV.Rows.Count & " Objects Loaded!"
+                            Status.Text = DataSetHere.Tables(0).Rows.Count & " Objects Loaded!"
                         Else
                             Dim sr = New StreamReader(Open.FileName)
                             Dim dt = New DataTable()
@@ -384,7 +386,7 @@ Public Class Form1
 
                             AddEventHandlers(DGV)
 
-                            Status.Text = DGV.Rows.Count & " Objects Loaded!"
+                            Status.Text = dt.Rows.Count & " Objects Loaded!"
                         End If
                     End If
                 End If

@@ -5,8 +5,7 @@ Public Class FileJobTests
         Dim form = Shown()
         Click(form.NewToolStripMenuItem)
         Assert.Equal("New Objects File", form.TabControl.SelectedTab.Text)
-        Assert.Equal({"Flags", "NumFaces", "NumPoints", "BucketOffSet", "SeqNum", "EditorScale", "Scale", "StartFace", "EndFace", "StartPoint", "EndPoint", "ScaledMinsX", "ScaledMinsY", "ScaledMinsZ", "ScaledMaxsX", "ScaledMaxsY", "ScaledMaxsZ", "ShapeIdx1", "ShapeIdx2", "ShapeIdx3", "ShapeIdx4", "ScaledOffSetsX", "ScaledOffSetsY", "ScaledOffSetsZ"},
-                     Grid(form).Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText))
+        Assert.Equal(Headers, Grid(form).Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText))
         Assert.Equal("0 Objects Loaded!", form.Status.Text)
         form.Close()
     End Sub

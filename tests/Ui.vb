@@ -5,6 +5,9 @@ Module Ui
     ' One record's 24 fields in column order, each of the type the file stores.
     Public ReadOnly Fields As Object() = {65535US, -2S, 3S, CSByte(-4), CSByte(5), -6, 7, 4000000000UI, 9UI, 10UI, 11UI, -12S, 13S, -14S, 15S, -16S, 17S, CSByte(-18), CSByte(19), CSByte(-20), CSByte(21), -22S, 23S, -24S}
 
+    ' The grid's columns, in record order.
+    Public ReadOnly Headers As String() = {"Flags", "NumFaces", "NumPoints", "BucketOffSet", "SeqNum", "EditorScale", "Scale", "StartFace", "EndFace", "StartPoint", "EndPoint", "ScaledMinsX", "ScaledMinsY", "ScaledMinsZ", "ScaledMaxsX", "ScaledMaxsY", "ScaledMaxsZ", "ShapeIdx1", "ShapeIdx2", "ShapeIdx3", "ShapeIdx4", "ScaledOffSetsX", "ScaledOffSetsY", "ScaledOffSetsZ"}
+
     Public Function Shown() As Populous_Object_Editor.Form1
         Dim form As New Populous_Object_Editor.Form1()
         form.Show()
