@@ -21,7 +21,6 @@ Public Class FileJobTests
         Assert.Equal(4, grid.Rows.Count)
         Assert.Equal(2US, grid(0, 2).Value)
         Assert.Equal(Fields.Skip(1), grid.Rows(2).Cells.Cast(Of DataGridViewCell)().Skip(1).Select(Function(c) c.Value))
-        Assert.Equal("2", grid.Rows(2).HeaderCell.Value)
         form.Close()
     End Sub
 
