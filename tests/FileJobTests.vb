@@ -48,23 +48,17 @@ Public Class FileJobTests
         Click(form.SaveToolStripMenuItem)
         original(54 + 7) = &HF9
         Assert.Equal(original, File.ReadAllBytes(path))
-        form.Close()
-    End Sub
 
-    <Fact>
-    Public Sub SaveAsWritesToTheChosenFileAndRetitlesTheTab()
-        Dim form = Shown()
-        Dim path = DatFile("objs0-4.dat", 2)
-        Dim target = TempPath("objs0-5.dat")
-        Click(form.OpenToolStripMenuItem, path)
-        Assert.Empty(Click(form.SaveAsToolStripMenuItem, target))
-        Assert.Equal(File.ReadAllBytes(path), File.ReadAllBytes(target))
+        ' A new tab has no file yet, so Save goes through Save As.
+        Dim target = TempPath("objs0-4.dat")
+        Click(form.NewToolStripMenuItem)
+        Assert.Empty(Click(form.SaveToolStripMenuItem, target))
         Assert.Equal(target, form.TabControl.SelectedTab.Text)
         form.Close()
     End Sub
 
     <Fact>
-    Public Sub SaveOfANewTabWritesTheTypedRowsThroughSaveAs()
+    Public Sub SaveAsWritesTheTypedRowsToTheChosenFileAndRetitlesTheTab()
         Dim form = Shown()
         Dim path = DatFile("objs0-6.dat", 2)
         Dim target = TempPath("objs0-7.dat")
@@ -72,7 +66,7 @@ Public Class FileJobTests
         For r = 0 To 1
             Grid(form).Rows.Add({CStr(r)}.Concat(Fields.Skip(1).Select(Function(f) f.ToString())).ToArray())
         Next
-        Assert.Empty(Click(form.SaveToolStripMenuItem, target))
+        Assert.Empty(Click(form.SaveAsToolStripMenuItem, target))
         Assert.Equal(target, form.TabControl.SelectedTab.Text)
         Assert.Equal(File.ReadAllBytes(path), File.ReadAllBytes(target))
 
