@@ -126,11 +126,12 @@ Public Class Form1
     End Sub
 
     Sub Load_ObjectsInfo(filepath)
+        Dim Reader As BinaryReader = Nothing
         Try
 
             ' Records are read from the current position until the stream's end, one 54-byte
             ' record per loop pass.
-            Dim Reader As New BinaryReader(File.Open(filepath, FileMode.Open))
+            Reader = New BinaryReader(File.Open(filepath, FileMode.Open))
 
             Dim newfile As New TabPage
             Dim DGV As New DataGridView
@@ -248,6 +249,7 @@ Public Class Form1
 
             Reader.Close()
         Catch ex As Exception
+            If Reader IsNot Nothing Then Reader.Close()
             MsgBox("An error occured!" & vbNewLine & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
@@ -345,12 +347,11 @@ Public Class Form1
                     Open.Filter = "XML (*.xml)|*.xml|Comma Delimited File(*.csv)|*.Csv"
                     If Open.ShowDialog = DialogResult.OK Then
                         If Open.FilterIndex = 1 Then
-                            Dim xmlFile As XmlReader
-                            xmlFile = XmlReader.Create(Open.FileName, New XmlReaderSettings())
                             Dim DataSetHere As DataSet
                             DataSetHere = New DataSet()
-                            DataSetHere.ReadXml(xmlFile)
-                            xmlFile.Close()
+                            Using xmlFile As XmlReader = XmlReader.Create(Open.FileName, New XmlReaderSettings())
+                                DataSetHere.ReadXml(xmlFile)
+                            End Using
                             ' 24 is the field count of one record with ShapeIdx split into four.
                             ' If the file yields no table, Tables(0) throws and the outer Catch
                             ' reports it.
@@ -363,20 +364,20 @@ Public Class Form1
                             DGV.DataSource = DataSetHere.Tables(0)
                             Status.Text = DataSetHere.Tables(0).Rows.Count & " Objects Loaded!"
                         Else
-                            Dim sr = New StreamReader(Open.FileName)
                             Dim dt = New DataTable()
-                            ' The first line is taken as the header. A line with fewer than 24
-                            ' comma-separated fields throws on the index, and fields past the 24th
-                            ' are dropped.
-                            Dim fields As String() = sr.ReadLine().Split(",")
-                            dt.Columns.AddRange(New DataColumn() {New DataColumn(fields(0)), New DataColumn(fields(1)), New DataColumn(fields(2)), New DataColumn(fields(3)), New DataColumn(fields(4)), New DataColumn(fields(5)), New DataColumn(fields(6)), New DataColumn(fields(7)), New DataColumn(fields(8)), New DataColumn(fields(9)), New DataColumn(fields(10)), New DataColumn(fields(11)), New DataColumn(fields(12)), New DataColumn(fields(13)), New DataColumn(fields(14)), New DataColumn(fields(15)), New DataColumn(fields(16)), New DataColumn(fields(17)), New DataColumn(fields(18)), New DataColumn(fields(19)), New DataColumn(fields(20)), New DataColumn(fields(21)), New DataColumn(fields(22)), New DataColumn(fields(23))})
-                            While sr.EndOfStream = False
-                                fields = sr.ReadLine().Split(",")
-                                Dim row As DataRow = dt.NewRow()
-                                row.ItemArray = New Object() {fields(0), fields(1), fields(2), fields(3), fields(4), fields(5), fields(6), fields(7), fields(8), fields(9), fields(10), fields(11), fields(12), fields(13), fields(14), fields(15), fields(16), fields(17), fields(18), fields(19), fields(20), fields(21), fields(22), fields(23)}
-                                dt.Rows.Add(row)
-                            End While
-                            sr.Close()
+                            Using sr = New StreamReader(Open.FileName)
+                                ' The first line is taken as the header. A line with fewer than 24
+                                ' comma-separated fields throws on the index, and fields past the 24th
+                                ' are dropped.
+                                Dim fields As String() = sr.ReadLine().Split(",")
+                                dt.Columns.AddRange(New DataColumn() {New DataColumn(fields(0)), New DataColumn(fields(1)), New DataColumn(fields(2)), New DataColumn(fields(3)), New DataColumn(fields(4)), New DataColumn(fields(5)), New DataColumn(fields(6)), New DataColumn(fields(7)), New DataColumn(fields(8)), New DataColumn(fields(9)), New DataColumn(fields(10)), New DataColumn(fields(11)), New DataColumn(fields(12)), New DataColumn(fields(13)), New DataColumn(fields(14)), New DataColumn(fields(15)), New DataColumn(fields(16)), New DataColumn(fields(17)), New DataColumn(fields(18)), New DataColumn(fields(19)), New DataColumn(fields(20)), New DataColumn(fields(21)), New DataColumn(fields(22)), New DataColumn(fields(23))})
+                                While sr.EndOfStream = False
+                                    fields = sr.ReadLine().Split(",")
+                                    Dim row As DataRow = dt.NewRow()
+                                    row.ItemArray = New Object() {fields(0), fields(1), fields(2), fields(3), fields(4), fields(5), fields(6), fields(7), fields(8), fields(9), fields(10), fields(11), fields(12), fields(13), fields(14), fields(15), fields(16), fields(17), fields(18), fields(19), fields(20), fields(21), fields(22), fields(23)}
+                                    dt.Rows.Add(row)
+                                End While
+                            End Using
                             DGV.DataSource = dt
                             'Set row ID for datagrid
                             For Each row As DataGridViewRow In DGV.Rows
