@@ -402,7 +402,6 @@ Public Class Form1
         Try
             If TabControl.TabPages.Count > 0 Then
                 If TabControl.SelectedTab.Controls.Count > 0 Then
-                    Dim DGV As DataGridView = TabControl.SelectedTab.Controls(0)
                     ' This title marks a tab that has no file path yet. Opened and saved tabs
                     ' carry their full path as the title, and Save writes back to that path.
                     If TabControl.SelectedTab.Text <> "New Objects File" Then
@@ -422,7 +421,6 @@ Public Class Form1
         Try
             If TabControl.TabPages.Count > 0 Then
                 If TabControl.SelectedTab.Controls.Count > 0 Then
-                    Dim DGV As DataGridView = TabControl.SelectedTab.Controls(0)
                     Dim SaveFile As New SaveFileDialog()
                     SaveFile.ShowHelp = True
                     SaveFile.Title = "Save Your File"
@@ -450,7 +448,6 @@ Public Class Form1
             ' Stops at Count - 2 so the grid's blank new-row placeholder, which is always the last
             ' row, is not written as a record.
             For row = 0 To DGV.Rows.Count - 2
-                Dim ColCount = DGV.Columns.Count
                 Dim ObjInfo As New ObjEditObjectsInfo
                 ObjInfo.ShapeIdx = New List(Of SByte)
                 ' Cell values convert implicitly to each field's type. Text from an imported file
