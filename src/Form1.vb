@@ -491,33 +491,33 @@ Public Class Form1
                 For Each row As ObjEditObjectsInfo In fileinfo
                     ' The write order must mirror the read order in Load_ObjectsInfo exactly, or
                     ' every field after a change shifts within the 54-byte record.
-                    Writer.Write(Convert.ToUInt16(row.flags))
-                    Writer.Write(Convert.ToInt16(row.NumFaces))
-                    Writer.Write(Convert.ToInt16(row.NumPoints))
-                    Writer.Write(Convert.ToSByte(row.BucketOffSet))
-                    Writer.Write(Convert.ToSByte(row.SeqNum))
-                    Writer.Write(Convert.ToInt32(row.EditorScale))
-                    Writer.Write(Convert.ToInt32(row.Scale))
-                    Writer.Write(Convert.ToUInt32(row.StartFace))
-                    Writer.Write(Convert.ToUInt32(row.EndFace))
-                    Writer.Write(Convert.ToUInt32(row.StartPoint))
-                    Writer.Write(Convert.ToUInt32(row.EndPoint))
-                    Writer.Write(Convert.ToInt16(row.ScaledMinsX))
-                    Writer.Write(Convert.ToInt16(row.ScaledMinsY))
-                    Writer.Write(Convert.ToInt16(row.ScaledMinsZ))
-                    Writer.Write(Convert.ToInt16(row.ScaledMaxsX))
-                    Writer.Write(Convert.ToInt16(row.ScaledMaxsY))
-                    Writer.Write(Convert.ToInt16(row.ScaledMaxsZ))
+                    Writer.Write(row.flags)
+                    Writer.Write(row.NumFaces)
+                    Writer.Write(row.NumPoints)
+                    Writer.Write(row.BucketOffSet)
+                    Writer.Write(row.SeqNum)
+                    Writer.Write(row.EditorScale)
+                    Writer.Write(row.Scale)
+                    Writer.Write(row.StartFace)
+                    Writer.Write(row.EndFace)
+                    Writer.Write(row.StartPoint)
+                    Writer.Write(row.EndPoint)
+                    Writer.Write(row.ScaledMinsX)
+                    Writer.Write(row.ScaledMinsY)
+                    Writer.Write(row.ScaledMinsZ)
+                    Writer.Write(row.ScaledMaxsX)
+                    Writer.Write(row.ScaledMaxsY)
+                    Writer.Write(row.ScaledMaxsZ)
                     Dim i As Integer = 0
                     Do
                         ' Writes the four ShapeIdx bytes, indexes 0 to 3, in the same slots they
                         ' were read from.
-                        Writer.Write(Convert.ToSByte(row.ShapeIdx(i)))
+                        Writer.Write(row.ShapeIdx(i))
                         i = i + 1
                     Loop Until i > 3
-                    Writer.Write(Convert.ToInt16(row.ScaledOffSetsX))
-                    Writer.Write(Convert.ToInt16(row.ScaledOffSetsY))
-                    Writer.Write(Convert.ToInt16(row.ScaledOffSetsZ))
+                    Writer.Write(row.ScaledOffSetsX)
+                    Writer.Write(row.ScaledOffSetsY)
+                    Writer.Write(row.ScaledOffSetsZ)
                 Next
             End Using
         Catch ex As Exception
