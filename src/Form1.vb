@@ -276,7 +276,7 @@ Public Class Form1
                                 ' XML element names come from the column Name, while the CSV
                                 ' header uses HeaderText. Both are set to the same text when
                                 ' columns are created.
-                                dt.Columns.Add(DGV.Columns(i).Name.ToString())
+                                dt.Columns.Add(DGV.Columns(i).Name)
                             Next
 
                             Dim NewRow As DataRow
@@ -287,7 +287,7 @@ Public Class Form1
                                 NewRow = dt.NewRow()
                                 For i = 0 To DGV.ColumnCount - 1
                                     Try
-                                        NewRow(dt.Columns(i).ColumnName.ToString()) = ((DGV.Rows(ii).Cells(i).Value).ToString)
+                                        NewRow(dt.Columns(i).ColumnName) = DGV.Rows(ii).Cells(i).Value.ToString
                                     Catch ex As Exception
 
                                     End Try
