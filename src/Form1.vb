@@ -314,7 +314,7 @@ Public Class Form1
                                 CSVSW.WriteLine(String.Join(",", headerCsv))
                                 For Each rowCsv In dataCsv
                                     ' Values are joined with plain commas and no quoting. The
-                                    ' import split at 320 reads them back only because numeric
+                                    ' CSV import's Split reads them back only because numeric
                                     ' cells contain no commas.
                                     CSVSW.WriteLine(String.Join(",", rowCsv))
                                 Next
